@@ -45,6 +45,7 @@ Public Class VBSample
         End If
         driver.setup("54", "30", "2", "3", "0", "3", "0")
         driver.sendcommand("DIRECTION 1")
+        driver.closeport()
     End Sub
 
     Private Sub print_barcode_btn_dr_Click(ByVal sender As Object, ByVal e As EventArgs) _
@@ -142,6 +143,7 @@ Public Class VBSample
         End If
         usb.setup_USB("54", "30", "2", "3", "0", "3", "0")
         usb.sendcommand_USB("DIRECTION 1")
+        usb.closeport_USB()
     End Sub
 
     Private Sub print_barcode_btn_usb_Click(ByVal sender As Object, ByVal e As EventArgs) _
