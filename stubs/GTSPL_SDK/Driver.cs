@@ -86,9 +86,9 @@ namespace GTSPL_SDK
             FontFamily family = new InstalledFontCollection().Families.FirstOrDefault(f => string.Equals(f.Name, facename, StringComparison.OrdinalIgnoreCase))
                 ?? FontFamily.GenericSansSerif;
             using (Font font = new Font(family, fontheight, style, GraphicsUnit.Pixel))
-            using (Bitmap measure = new Bitmap(1, 1))
             {
-                SizeF size = Graphics.FromImage(measure).MeasureString(content, font);
+                SizeF size;
+                using (Graphics measure = Graphics.FromImage(new Bitmap(1, 1))) size = measure.MeasureString(content, font);
                 double angle = rotation * Math.PI / 180;
                 double cos = Math.Abs(Math.Cos(angle)), sin = Math.Abs(Math.Sin(angle));
                 int width = (int)Math.Ceiling(size.Width * cos + size.Height * sin);
