@@ -21,9 +21,9 @@ namespace GTSPL_SDK
             return folder == null ? null : Path.Combine(folder, name);
         }
 
-        protected int open(string name)
+        public int openport(string printername)
         {
-            printer = PrinterFile(name);
+            printer = PrinterFile(printername);
             if (printer == null || !File.Exists(printer)) return 0;
             job = new MemoryStream();
             return 1;
@@ -36,8 +36,6 @@ namespace GTSPL_SDK
             job.Write(data, 0, data.Length);
             job.Write(new byte[] { 13, 10 }, 0, 2);
         }
-
-        public int openport(string printername) { return open(printername); }
 
         /// <summary>The job reaches the printer, as a print job does, when its port closes.</summary>
         public void closeport()

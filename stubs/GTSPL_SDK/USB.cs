@@ -5,7 +5,7 @@ namespace GTSPL_SDK
 {
     public class USB : Driver
     {
-        public int openport_USB() { return open("USB"); }
+        public int openport_USB() { return openport("USB"); }
         public void closeport_USB() { closeport(); }
         public void sendcommand_USB(string command) { sendcommand(command); }
         public void setup_USB(string width, string height, string speed, string density, string sensor, string vertical, string offset) { setup(width, height, speed, density, sensor, vertical, offset); }
