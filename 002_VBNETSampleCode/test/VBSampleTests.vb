@@ -48,12 +48,13 @@ Public Class VBSampleTests
         Return boxes
     End Function
 
-    ''' <summary>The printer's file as text, and the pattern of a job: its lines joined by "|", "@name" for
-    ''' the DOWNLOAD of that file, and a line "BITMAP x,y," for a bitmap drawn there.</summary>
+    ''' <summary>The printer's file as text.</summary>
     Private Function Sent(printer As String) As String
         Return File.ReadAllText(Path.Combine(printers, printer), Encoding.GetEncoding(28591))
     End Function
 
+    ''' <summary>The pattern of a job: its lines joined by "|", "@name" for the DOWNLOAD of that file, and
+    ''' a line "BITMAP x,y," for a bitmap drawn there.</summary>
     Private Shared Function Job(lines As String) As String
         Return "^" & String.Join("", lines.Split("|"c).Select(AddressOf Line)) & "$"
     End Function
