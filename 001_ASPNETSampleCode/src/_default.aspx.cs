@@ -34,11 +34,11 @@ namespace ASP.NET_SampleCode
         /// on the page; any other value goes to USB. An empty printer name returns 0 without trying
         /// to open anything.
         /// </summary>
-        public int openport(String devie)
+        public int openport(String device)
         {
             int result = 0;
             string printername = printeNameTxt.Text;
-            if (devie.Equals("d"))
+            if (device.Equals("d"))
             {
                 if (printername.Equals(""))
                 {
