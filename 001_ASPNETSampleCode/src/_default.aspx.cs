@@ -301,16 +301,16 @@ namespace ASP.NET_SampleCode
         }
         #endregion
         #region
-        public void MsgBox(String ex, Page pg, Object obj)
+        public void MsgBox(String message, Page pg, Object obj)
         {
             // Single quotes are removed because the text sits inside a single-quoted JavaScript
             // string; CRLF becomes a \n escape so multi-line text stays on one script line.
-            string s = "<SCRIPT language='javascript'>alert('" + ex.ToString().Replace("\r\n", "\\n").Replace("'", "") + "'); </SCRIPT>";
+            string s = "<SCRIPT language='javascript'>alert('" + message.Replace("\r\n", "\\n").Replace("'", "") + "'); </SCRIPT>";
             Type cstype = obj.GetType();
             ClientScriptManager csm = pg.ClientScript;
             // The script text is also the key, so the same message registered twice in one request
             // appears only once.
-            csm.RegisterClientScriptBlock(cstype, s, s.ToString());
+            csm.RegisterClientScriptBlock(cstype, s, s);
         }
         #endregion
     }
